@@ -28,7 +28,7 @@ Public Class SalesOrderDetailTransactionDataAdapter
         )
     End Sub
 
-    Public Property Transaction() As System.Data.IDbTransaction Implements System.Data.IDataAdapter.Transaction
+    Public Property Transaction() As System.Data.IDbTransaction
         Get
             Return daCurrentTransaction
         End Get
