@@ -168,7 +168,7 @@ Public Class SalesOrderStatusDataAdapter
     End Function
 
     Public Overridable Function Fill(ByVal dataSet As DataSet) As Integer Implements System.Data.IDataAdapter.Fill, ISalesOrderStatusDataAdapter.Fill
-        SalesOrderStatusSet = CType(dataSet, SalesOrderStatusDataSet)
+        SalesOrderStatusSet = TryCast(dataSet, SalesOrderStatusDataSet)
         If SalesOrderStatusSet Is Nothing Then
             SalesOrderStatusSet = New SalesOrderStatusDataSet()
             Me.Fill(SalesOrderStatusSet)
