@@ -65,3 +65,33 @@ Public Class TestDatabase
         File.Delete(m_Path)
     End Sub
 End Class
+
+''' <summary>
+''' Saves orders and lines through adapters from the factory, as a caller would.
+''' </summary>
+Public Module TestData
+
+    Public Function SaveOrder(ByVal factory As SimpleDataAdapterFactory, ByVal orderNo As String) As Long
+        Dim orders As New SalesOrderDataSet()
+        Dim order As SalesOrderDataSet.SalesOrderRow = orders.SalesOrder.NewSalesOrderRow()
+        order("SalesOrderNo") = orderNo
+        order("SalesOrderIsOpen") = True
+        orders.SalesOrder.AddSalesOrderRow(order)
+        factory.GetSalesOrderDataAdapter().Update(orders)
+        Return order.SalesOrderID
+    End Function
+
+    Public Function SaveLines(ByVal factory As SimpleDataAdapterFactory, ByVal salesOrderID As Long, ByVal ParamArray itemNos As String()) As SalesOrderDetailDataSet
+        Dim lines As New SalesOrderDetailDataSet()
+        For Each itemNo As String In itemNos
+            Dim line As SalesOrderDetailDataSet.SalesOrderDetailRow = lines.SalesOrderDetail.NewSalesOrderDetailRow()
+            line.SalesOrderID = salesOrderID
+            line("ItemNo") = itemNo
+            line("ItemQty") = "1"
+            lines.SalesOrderDetail.AddSalesOrderDetailRow(line)
+        Next
+        factory.GetSalesOrderDetailDataAdapter().Update(lines)
+        Return lines
+    End Function
+
+End Module
