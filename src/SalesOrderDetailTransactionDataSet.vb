@@ -1,7 +1,7 @@
 ''' <summary>
-''' Typed data set holding one table, SalesOrderDetailTransaction. It carries only what the adapters use: the
-''' columns with their types and key, the typed table and row, and the key properties the
-''' adapters set.
+''' Typed data set holding one table, SalesOrderDetailTransaction. It carries only what the
+''' adapters use: the columns with their types and key, the typed table and row, and the key
+''' properties the adapters set.
 ''' </summary>
 <Serializable()> _
 Public Class SalesOrderDetailTransactionDataSet

@@ -6,6 +6,8 @@ Namespace Deklarit.Data
 
     Public Class SqlServer2005Handler
 
+        Private Shared ReadOnly SelectTop As New Regex("\bSELECT\s+TOP\s+(\d+)\s", RegexOptions.IgnoreCase)
+
         ''' <summary>
         ''' Drops the NOLOCK and UPDLOCK hints, turns SELECT TOP n into LIMIT n at the end of the
         ''' same SELECT, SCOPE_IDENTITY() into last_insert_rowid() and BIGINT IDENTITY(1,1) into
@@ -15,7 +17,7 @@ Namespace Deklarit.Data
             sql = Regex.Replace(sql, "\s*WITH\s*\(\s*(NOLOCK|UPDLOCK)\s*\)", " ", RegexOptions.IgnoreCase)
             sql = Regex.Replace(sql, "SCOPE_IDENTITY\s*\(\s*\)", "last_insert_rowid()", RegexOptions.IgnoreCase)
             sql = Regex.Replace(sql, "BIGINT\s+IDENTITY\s*\(\s*1\s*,\s*1\s*\)", "INTEGER", RegexOptions.IgnoreCase)
-            Dim top As Match = Regex.Match(sql, "\bSELECT\s+TOP\s+(\d+)\s", RegexOptions.IgnoreCase)
+            Dim top As Match = SelectTop.Match(sql)
             Do While top.Success
                 ' The SELECT ends at the parenthesis that closes its subquery, at a semicolon, or
                 ' at the end of the text.
@@ -35,7 +37,7 @@ Namespace Deklarit.Data
                 Loop
                 sql = sql.Substring(0, top.Index) & "SELECT " & sql.Substring(top.Index + top.Length, last - top.Index - top.Length) &
                     " LIMIT " & top.Groups(1).Value & " " & sql.Substring(last)
-                top = Regex.Match(sql, "\bSELECT\s+TOP\s+(\d+)\s", RegexOptions.IgnoreCase)
+                top = SelectTop.Match(sql)
             Loop
             Return sql
         End Function

@@ -8,8 +8,8 @@ Imports Microsoft.Data.Sqlite
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' Does a caller's part for one test class: registers the provider, hands the configuration to
-''' SimpleDataAdapterFactory and creates the tables from Schema.sql in a fresh SQLite file.
+''' Does a caller's part for one test class: registers the provider, creates the tables from
+''' Schema.sql in a fresh SQLite file and hands its configuration to SimpleDataAdapterFactory.
 ''' </summary>
 Public Class TestDatabase
     Implements IDisposable, IDeklaritConfiguration
@@ -18,7 +18,6 @@ Public Class TestDatabase
 
     Public Sub New()
         DbProviderFactories.RegisterFactory("System.Data.SqlClient", System.Data.SqlClient.SqlClientFactory.Instance)
-        Factory()
         Dim store As New DataStore(New SqlServer2005Handler(), "System.Data.SqlClient", ConnectionString, DeklaritTransaction.TransactionSlotName)
         store.GetReadWriteConnection(Nothing).GetCommand(File.ReadAllText(Path.Combine(AppContext.BaseDirectory, "Schema.sql")), False).ExecuteStmt()
         store.Dispose()
