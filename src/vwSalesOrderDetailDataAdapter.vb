@@ -141,8 +141,8 @@ Public Class vwSalesOrderDetailDataAdapter
     Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
 
 ' Begin Fill Schema
-        Dim adoTables() As System.Data.DataTable = New DataTable(dataSet.Tables.Count) {}  'dkM-DataSetOmit-
-        dataSet.Tables.CopyTo(adoTables, dataSet.Tables.Count)
+        Dim adoTables() As System.Data.DataTable = New DataTable(dataSet.Tables.Count - 1) {}  'dkM-DataSetOmit-
+        dataSet.Tables.CopyTo(adoTables, 0)
         Return adoTables
 
         'End Fill Schema

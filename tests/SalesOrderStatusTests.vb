@@ -2,7 +2,8 @@ Imports Microsoft.Data.Sqlite
 Imports Microsoft.Practices.EnterpriseLibrary.Common.Configuration
 
 ''' <summary>
-''' J1, J2 and J3: the factory, and loading and saving sales order statuses.
+''' J1, J2, J3, J13 and J14: the factory, loading and saving sales order statuses, their DataSet's
+''' serialization, and the tables FillSchema describes.
 ''' </summary>
 Public Class SalesOrderStatusTests
     Implements IClassFixture(Of TestDatabase)
@@ -194,6 +195,35 @@ Public Class SalesOrderStatusTests
         Assert.False(Load(first).SalesOrderStatus(0).IsGetDataFromDeviceRequired)
         Assert.Equal(count, m_Database.Count("SalesOrderStatus"))
         Assert.Equal(DataRowState.Modified, saved.SalesOrderStatus(0).RowState)
+    End Sub
+
+    <Fact>
+    Public Sub FillSchemaReturnsTheDataSetsTablesAndNothingElse()
+        Dim adapters As Object() = {m_Factory.GetSalesOrderStatusDataAdapter(), m_Factory.GetSalesOrderDataAdapter(), m_Factory.GetSalesOrderDetailDataAdapter(), m_Factory.GetSalesOrderDetailTransactionDataAdapter(), m_Factory.GetvwSalesOrderDetailDataAdapter()}
+        Dim dataSets As DataSet() = {New SalesOrderStatusDataSet(), New SalesOrderDataSet(), New SalesOrderDetailDataSet(), New SalesOrderDetailTransactionDataSet(), New vwSalesOrderDetailDataSet()}
+        For i As Integer = 0 To adapters.Length - 1
+            Assert.Equal(New DataTable() {dataSets(i).Tables(0)}, CType(adapters(i), IDataAdapter).FillSchema(dataSets(i), SchemaType.Source))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub LoadedStatusesSurviveAnXmlSerializerRoundTripWithOrWithoutTheSchema()
+        SaveStatuses(True, False)
+        Dim statuses As New SalesOrderStatusDataSet()
+        m_Factory.GetSalesOrderStatusDataAdapter().Fill(statuses)
+        Dim serializer As New System.Xml.Serialization.XmlSerializer(GetType(SalesOrderStatusDataSet))
+
+        For Each mode As SchemaSerializationMode In {SchemaSerializationMode.IncludeSchema, SchemaSerializationMode.ExcludeSchema}
+            statuses.SchemaSerializationMode = mode
+            Dim text As New System.IO.StringWriter()
+            serializer.Serialize(text, statuses)
+            Dim copy As SalesOrderStatusDataSet = CType(serializer.Deserialize(New System.IO.StringReader(text.ToString())), SalesOrderStatusDataSet)
+
+            Assert.Equal(statuses.SalesOrderStatus.Count, copy.SalesOrderStatus.Count)
+            For Each row As SalesOrderStatusDataSet.SalesOrderStatusRow In statuses.SalesOrderStatus
+                Assert.Equal(row.IsGetDataFromDeviceRequired, copy.SalesOrderStatus.FindBySalesOrderStatusID(row.SalesOrderStatusID).IsGetDataFromDeviceRequired)
+            Next
+        Next
     End Sub
 
     <Fact>
