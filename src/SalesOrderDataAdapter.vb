@@ -307,6 +307,7 @@ Public Class SalesOrderDataAdapter
                 Cleanup()
             End Try
         Else
+            Cleanup()
             Throw New System.ArgumentException(resourceManager.GetString("nulldset"))
         End If
     End Function
@@ -950,9 +951,9 @@ Public Class SalesOrderDataAdapter
         IsModified = 0
         m_WhereString = ""
 
-        ' An explicitly set Transaction is kept. Otherwise the transaction stored in the
-        ' thread's named data slot is used, so work on the same thread joins it.
-        If Transaction Is Nothing Then
+        ' An explicitly set Transaction is kept until it has ended. Otherwise the transaction
+        ' stored in the thread's named data slot is used, so work on the same thread joins it.
+        If Transaction Is Nothing OrElse Transaction.Connection Is Nothing Then
             Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
         End If
     End Sub

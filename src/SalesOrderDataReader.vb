@@ -33,6 +33,9 @@ Public Class SalesOrderDataReader
     'can loop through the table.
     Private Sub init_reader()
 
+        ' Releases what an earlier Open left open before this one replaces it.
+        Dispose()
+
         'Initialize the reader state and the transaction
         Initialize()
 
@@ -141,7 +144,7 @@ Public Class SalesOrderDataReader
                 ' connection throws.
                 Try
                     'Close the connection.
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
                     'Breaks the circular reference involved in garbage collection and frees resources.
                     Cleanup()
@@ -167,7 +170,7 @@ Public Class SalesOrderDataReader
     Protected Sub Cleanup()
 
         'Dispose of the data store to break the circular reference
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
 
     End Sub
 
@@ -183,10 +186,10 @@ Public Class SalesOrderDataReader
         scmdbuf = ""
 
         'Initialize the transaction
-        If (Transaction Is Nothing) Then
+        If (Transaction Is Nothing OrElse Transaction.Connection Is Nothing) Then
             ' When no transaction was set, the one stored in the thread's named data slot is
             ' joined, so a transaction started elsewhere on the same thread is picked up here. An
-            ' explicitly set transaction always wins.
+            ' explicitly set transaction wins until it has ended.
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
         End If
 

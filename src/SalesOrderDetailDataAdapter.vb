@@ -510,6 +510,7 @@ Public Class SalesOrderDetailDataAdapter
             End Try
         Else
             ' A null dataset is rejected before any transaction is started.
+            Me.Cleanup()
             Throw New ArgumentException(resourceManager.GetString("nulldset"))
         End If
         Return 0
@@ -1131,8 +1132,8 @@ Public Class SalesOrderDetailDataAdapter
 
       
         ' When no transaction has been set, the one stored in the thread's named data slot is
-        ' used. Once picked up, it stays set for later calls on this instance.
-        If Transaction Is Nothing Then
+        ' used. Once picked up, it stays set for later calls on this instance until it has ended.
+        If Transaction Is Nothing OrElse Transaction.Connection Is Nothing Then
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
         End If
 

@@ -31,6 +31,8 @@ Public Class SalesOrderDetailDataReader : Implements IDisposable
   End Sub
 
   Private Sub init_reader()
+    ' Releases what an earlier Open left open before this one replaces it.
+    Dispose()
     Initialize()
     dsDefault = New DataStore(New SqlServer2005Handler(), "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
 
@@ -147,7 +149,7 @@ Public Class SalesOrderDetailDataReader : Implements IDisposable
       Finally
         Try
           'Close the connection
-          connDefault.Close()
+          If connDefault IsNot Nothing Then connDefault.Close()
         Finally
           'Dispose the whole dataStore
           Cleanup()
@@ -161,7 +163,7 @@ Public Class SalesOrderDetailDataReader : Implements IDisposable
   End Sub
 
   Protected Sub Cleanup()
-    dsDefault.Dispose()
+    If dsDefault IsNot Nothing Then dsDefault.Dispose()
      
   End Sub
 
@@ -169,9 +171,9 @@ Public Class SalesOrderDetailDataReader : Implements IDisposable
     m_Disposed = False
     m_Closed = False
     scmdbuf = ""
-    If Me.Transaction Is Nothing Then
+    If Me.Transaction Is Nothing OrElse Me.Transaction.Connection Is Nothing Then
       ' An explicitly set Transaction takes precedence; the thread's slot is consulted only when
-      ' none was set.
+      ' none was set or the one set has ended.
       Me.Transaction = DirectCast(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
     End If
   End Sub

@@ -231,6 +231,7 @@ Public Class SalesOrderDetailTransactionDataAdapter
                 Cleanup()
             End Try
         Else
+            Cleanup()
             Throw New System.ArgumentException(resourceManager.GetString("nulldset"))
         End If
         Return 0
@@ -654,7 +655,7 @@ Public Class SalesOrderDetailTransactionDataAdapter
         m_WhereString = ""
         ' When no transaction was assigned, the one stored in the thread's named data slot is
         ' used, so the connection joins work already in progress on this thread.
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse Transaction.Connection Is Nothing Then
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
         End If
     End Sub

@@ -27,6 +27,8 @@ Public Class SalesOrderDetailTransactionDataReader
   End Sub
 
   Private Sub init_reader()
+    ' Releases what an earlier Open left open before this one replaces it.
+    Dispose()
     Initialize()
     dsDefault = New DataStore(New SqlServer2005Handler(), _
     "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
@@ -89,7 +91,7 @@ Public Class SalesOrderDetailTransactionDataReader
         End If
       Finally
         Try
-          connDefault.Close()
+          If connDefault IsNot Nothing Then connDefault.Close()
         Finally
           Cleanup()
         End Try
@@ -102,7 +104,7 @@ Public Class SalesOrderDetailTransactionDataReader
   End Sub
 
   Protected Sub Cleanup()
-    dsDefault.Dispose()
+    If dsDefault IsNot Nothing Then dsDefault.Dispose()
   End Sub
 
   Private Sub Initialize()
@@ -110,8 +112,8 @@ Public Class SalesOrderDetailTransactionDataReader
     m_Closed = False
     scmdbuf = ""
     ' A transaction set explicitly wins. Otherwise the one stored in the thread's named slot is
-    ' joined, and it stays set for later opens.
-    If Me.Transaction Is Nothing Then
+    ' joined, and it stays set for later opens until it has ended.
+    If Me.Transaction Is Nothing OrElse Me.Transaction.Connection Is Nothing Then
       Me.Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
     End If
   End Sub

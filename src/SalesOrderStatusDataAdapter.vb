@@ -296,7 +296,8 @@ Public Class SalesOrderStatusDataAdapter
                 Cleanup()
             End Try
         Else
-            ' A null dataset is rejected here after the connection has been obtained.
+            ' A null dataset is rejected here, after the connection obtained above is released.
+            Cleanup()
             Throw New ArgumentException(resourceManager.GetString("nulldset"))
         End If
         Return 0
@@ -708,7 +709,7 @@ dsDefault.Db.GetBoolean(SalesOrderStatusSelect4, 1)
         m_WhereString = ""
         ' When no transaction was assigned, the one stored in the thread's named data slot is
         ' picked up. Earlier work on the same thread is then joined rather than run on its own.
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse Transaction.Connection Is Nothing Then
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
         End If
     End Sub

@@ -531,7 +531,7 @@ Public Class SalesOrderStatusDataSet
 
             Dim attribute2 As XmlSchemaAttribute = New XmlSchemaAttribute()
             attribute2.Name = "tableTypeName"
-            attribute2.FixedValue = "InvoiceDataTable"
+            attribute2.FixedValue = "SalesOrderStatusDataTable"
             type.Attributes.Add(attribute2)
 
             type.Particle = sequence

@@ -168,8 +168,8 @@ Public Class vwSalesOrderDetailDataAdapter
 	Private Sub SetFillParameters(ByVal strSalesOrderNo As String)
 		If fillDataParameters Is Nothing Then
 			GetFillParameters()
-			fillDataParameters(0).Value = strSalesOrderNo
 		End If
+		fillDataParameters(0).Value = strSalesOrderNo
 	End Sub
 
 	Overridable Overloads Function Fill(ByVal dataSet As vwSalesOrderDetailDataSet, ByVal strSalesOrderNo As String) As Integer Implements IvwSalesOrderDetailDataAdapter.Fill
@@ -509,7 +509,7 @@ Public Class vwSalesOrderDetailDataAdapter
 		m_ItemActualQty = ""
 
 
-        If (Transaction Is Nothing) Then
+        If (Transaction Is Nothing OrElse Transaction.Connection Is Nothing) Then
             Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
         End If
 

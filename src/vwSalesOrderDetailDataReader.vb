@@ -14,6 +14,8 @@ Public Class vwSalesOrderDetailDataReader : Implements IDisposable
     End Sub
 
     Private Sub init_reader()
+        ' Releases what an earlier Open left open before this one replaces it.
+        Dispose()
         Initialize()
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
@@ -74,10 +76,10 @@ Public Class vwSalesOrderDetailDataReader : Implements IDisposable
             ' The nested Finally blocks still close the connection and dispose the DataStore if
             ' closing the reader throws.
             Try
-                SalesOrderDetailSelect3.Close()
+                If SalesOrderDetailSelect3 IsNot Nothing Then SalesOrderDetailSelect3.Close()
             Finally
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
 
                     Cleanup()
@@ -166,7 +168,7 @@ Public Class vwSalesOrderDetailDataReader : Implements IDisposable
 #End Region
 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
     End Sub
 
     Private Sub Initialize()
@@ -177,7 +179,7 @@ Public Class vwSalesOrderDetailDataReader : Implements IDisposable
         m_WhereString = ""
         ' A transaction set through the property takes precedence. Otherwise it comes from the
         ' thread's named data slot.
-        If (Transaction Is Nothing) Then
+        If (Transaction Is Nothing OrElse Transaction.Connection Is Nothing) Then
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
         End If
     End Sub

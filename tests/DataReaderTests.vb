@@ -101,4 +101,12 @@ Public Class DataReaderTests
         Assert.Equal(0, m_Factory.GetSalesOrderDetailDataAdapter().GetRecordCountBySalesOrderID(order))
     End Sub
 
+    <Fact>
+    Public Sub ReadersNeverOpenedCloseQuietly()
+        Dim readers As IDisposable() = {New SalesOrderStatusDataReader(), New SalesOrderDataReader(), New SalesOrderDetailDataReader(), New SalesOrderDetailTransactionDataReader(), New vwSalesOrderDetailDataReader()}
+        For Each reader As IDisposable In readers
+            reader.Dispose()
+        Next
+    End Sub
+
 End Class

@@ -44,4 +44,21 @@ Public Class DeklaritTransactionTests
         Assert.Equal(lines, m_Database.Count("SalesOrderDetail"))
     End Sub
 
+    <Fact>
+    Public Sub ReaderAndAdapterUsedAgainAfterTheCommitRunOnTheirOwn()
+        Dim reader As New SalesOrderDataReader()
+        Dim adapter As ISalesOrderDataAdapter = m_Factory.GetSalesOrderDataAdapter()
+        Dim order As Long
+        Using transaction As IDeklaritTransaction = m_Factory.GetDeklaritTransaction()
+            order = SaveOrder(m_Factory, "SO-42")
+            Assert.True(reader.OpenBySalesOrderID(order).Read())
+            reader.Close()
+            Assert.True(adapter.FillBySalesOrderID(New SalesOrderDataSet(), order))
+            transaction.Commit()
+        End Using
+        Assert.True(reader.OpenBySalesOrderID(order).Read())
+        reader.Close()
+        Assert.True(adapter.FillBySalesOrderID(New SalesOrderDataSet(), order))
+    End Sub
+
 End Class

@@ -224,6 +224,8 @@ Public Class SalesOrderStatusTests
                 Assert.Equal(row.IsGetDataFromDeviceRequired, copy.SalesOrderStatus.FindBySalesOrderStatusID(row.SalesOrderStatusID).IsGetDataFromDeviceRequired)
             Next
         Next
+        Dim tableType As System.Xml.Schema.XmlSchemaComplexType = SalesOrderStatusDataSet.SalesOrderStatusDataTable.GetTypedTableSchema(New System.Xml.Schema.XmlSchemaSet())
+        Assert.Equal("SalesOrderStatusDataTable", CType(tableType.Attributes(1), System.Xml.Schema.XmlSchemaAttribute).FixedValue)
     End Sub
 
     <Fact>

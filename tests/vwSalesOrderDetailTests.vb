@@ -75,6 +75,11 @@ Public Class vwSalesOrderDetailTests
         Dim page As New vwSalesOrderDetailDataSet()
         adapter.FillPage(page, 0, 2)
         Assert.Equal({"X"}, ItemNos(page))
+
+        adapter.Fill(New vwSalesOrderDetailDataSet(), "SO-20")
+        Dim latest As New vwSalesOrderDetailDataSet()
+        adapter.Fill(latest)
+        Assert.Equal({"A", "B", "C", "D", "E"}, ItemNos(latest))
     End Sub
 
     <Fact>
