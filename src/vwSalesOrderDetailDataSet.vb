@@ -36,18 +36,6 @@ Public Class vwSalesOrderDetailDataSet
             Me.EndInit()
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Me.Rows.Count
-            End Get
-        End Property
-
-        Public Default ReadOnly Property Item(ByVal index As Integer) As SalesOrderDetailRow
-            Get
-                Return CType(Me.Rows(index), SalesOrderDetailRow)
-            End Get
-        End Property
-
         Public Sub AddSalesOrderDetailRow(ByVal row As SalesOrderDetailRow)
             Me.Rows.Add(row)
         End Sub
