@@ -206,14 +206,14 @@ Namespace Deklarit.Data
                 Return Prepared().ExecuteNonQuery()
             Catch ex As SqliteException When IsBusy(ex)
                 Locked = True
-            Catch ex As SqliteException When ex.SqliteExtendedErrorCode = 787 AndAlso (ErrorMask And (ErrorMask.ForeignKey Or ErrorMask.ForeignKeyError)) <> 0
+            Catch ex As SqliteException When ex.SqliteExtendedErrorCode = SQLitePCL.raw.SQLITE_CONSTRAINT_FOREIGNKEY AndAlso (ErrorMask And (ErrorMask.ForeignKey Or ErrorMask.ForeignKeyError)) <> 0
                 ForeignKeyError = True
             End Try
             Return 0
         End Function
 
         Private Shared Function IsBusy(ByVal ex As SqliteException) As Boolean
-            Return ex.SqliteErrorCode = 5 OrElse ex.SqliteErrorCode = 6
+            Return ex.SqliteErrorCode = SQLitePCL.raw.SQLITE_BUSY OrElse ex.SqliteErrorCode = SQLitePCL.raw.SQLITE_LOCKED
         End Function
     End Class
 
