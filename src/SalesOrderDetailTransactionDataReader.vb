@@ -1,4 +1,3 @@
-Imports System.Configuration.ConfigurationSettings
 Imports Deklarit
 Imports Deklarit.Data
 Imports System

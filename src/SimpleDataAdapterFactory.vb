@@ -3,7 +3,6 @@ Imports System.Data
 Imports System.Resources
 Imports Deklarit.Data
 Imports Deklarit.Configuration
-Imports Deklarit.Exceptions
 Imports Deklarit.Utils
 Imports Microsoft.Practices.EnterpriseLibrary.Common
 Imports Microsoft.Practices.EnterpriseLibrary.PolicyInjection

@@ -6,7 +6,6 @@ Imports System.Resources
 Imports System.Globalization
 Imports Deklarit.Data
 Imports Deklarit.Configuration
-Imports Deklarit.Exceptions
 Imports Deklarit.Utils
 
 Public Class vwSalesOrderDetailDataAdapter
