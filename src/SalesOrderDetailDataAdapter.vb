@@ -195,7 +195,7 @@ Public Class SalesOrderDetailDataAdapter
 	        ' When GetFillParameters has been called and its first parameter given a value, Fill
 	        ' loads the single row with that SalesOrderDetailID. That value is parsed from its
 	        ' string form as a Long.
-	        Fill(dataSet, CType(Long.Parse(Me.fillDataParameters(0).Value.ToString()), Long))
+	        Fill(dataSet, Long.Parse(Me.fillDataParameters(0).Value.ToString()))
         Else
             Try
                 Me.InitializeMembers()

@@ -181,7 +181,7 @@ Public Class SalesOrderDetailTransactionDataAdapter
         If SalesOrderDetailTransactionSelect1.IsDBNull(0) Then
             recordCount = 0
         Else
-            recordCount = CType(SalesOrderDetailTransactionSelect1.GetInt32(0), Integer)
+            recordCount = SalesOrderDetailTransactionSelect1.GetInt32(0)
         End If
         SalesOrderDetailTransactionSelect1.Close()
         Return recordCount
@@ -570,7 +570,7 @@ Public Class SalesOrderDetailTransactionDataAdapter
         ' Leaves rowSalesOrderDetailTransaction on the last row in the table. The fresh row
         ' created after the final read is never added to the table.
         If SalesOrderDetailTransactionSet.SalesOrderDetailTransaction.Count > 0 Then
-            rowSalesOrderDetailTransaction = CType(SalesOrderDetailTransactionSet.SalesOrderDetailTransaction(SalesOrderDetailTransactionSet.SalesOrderDetailTransaction.Count - 1), SalesOrderDetailTransactionDataSet.SalesOrderDetailTransactionRow)
+            rowSalesOrderDetailTransaction = SalesOrderDetailTransactionSet.SalesOrderDetailTransaction(SalesOrderDetailTransactionSet.SalesOrderDetailTransaction.Count - 1)
         End If
     End Sub
     Private Sub LoadBySalesOrderDetailTransactionID(ByVal startRow As Integer, ByVal maxRows As Integer)
@@ -580,7 +580,7 @@ Public Class SalesOrderDetailTransactionDataAdapter
         SalesOrderDetailTransactionSet.SalesOrderDetailTransaction.EndLoadData()
         SalesOrderDetailTransactionSet.EnforceConstraints = EnforceSave
         If SalesOrderDetailTransactionSet.SalesOrderDetailTransaction.Count > 0 Then
-            rowSalesOrderDetailTransaction = CType(SalesOrderDetailTransactionSet.SalesOrderDetailTransaction(SalesOrderDetailTransactionSet.SalesOrderDetailTransaction.Count - 1), SalesOrderDetailTransactionDataSet.SalesOrderDetailTransactionRow)
+            rowSalesOrderDetailTransaction = SalesOrderDetailTransactionSet.SalesOrderDetailTransaction(SalesOrderDetailTransactionSet.SalesOrderDetailTransaction.Count - 1)
         End If
     End Sub
     Private Sub AddRowSalesorderdetailtransaction()

@@ -427,7 +427,7 @@ Public Class SalesOrderStatusDataAdapter
         ' SCOPE_IDENTITY returns a numeric value, so it is read as Decimal and converted to Int64.
         ' The new key is written into the row before the Updated event, so handlers see it. Update
         ' then keeps it when it accepts changes.
-        rowSalesOrderStatus.SalesOrderStatusID = Convert.ToInt64((drInsert.GetDecimal(0)))
+        rowSalesOrderStatus.SalesOrderStatusID = Convert.ToInt64(drInsert.GetDecimal(0))
         drInsert.Close()
         ' The Updated event fires after the statement has run but before commit. A handler
         ' exception still rolls back the whole Update.

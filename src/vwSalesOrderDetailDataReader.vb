@@ -63,7 +63,7 @@ Public Class vwSalesOrderDetailDataReader : Implements IDisposable
         cmSalesOrderDetailSelect3.ErrorMask = cmSalesOrderDetailSelect3.ErrorMask Or ErrorMask.Lock
         ' Configuration.ReaderCommandBehavior is used only when there is no transaction. Inside
         ' one, the reader runs with CommandBehavior.Default.
-        SalesOrderDetailSelect3 = cmSalesOrderDetailSelect3.ExecuteReader(CType(IIf(daCurrentTransaction Is Nothing, Configuration.ReaderCommandBehavior, CommandBehavior.Default), CommandBehavior))
+        SalesOrderDetailSelect3 = cmSalesOrderDetailSelect3.ExecuteReader(IIf(daCurrentTransaction Is Nothing, Configuration.ReaderCommandBehavior, CommandBehavior.Default))
 
         Return SalesOrderDetailSelect3
 
@@ -153,7 +153,7 @@ Public Class vwSalesOrderDetailDataReader : Implements IDisposable
     Private Shared attributeNames() As String = {"TM1.[SalesOrderDetailID]", "TM1.[SalesOrderID]", "T2.[SalesOrderNo]", "TM1.[ItemNo]", "TM1.[ItemDescription]", "TM1.[ItemQty]", "TM1.[ItemActualQty]"}
 
     Public Shared Function GetAttributeName(ByVal attribute As Attribute) As String
-        Return attributeNames(CInt(attribute))
+        Return attributeNames(attribute)
     End Function
 
     Public Enum Attribute
