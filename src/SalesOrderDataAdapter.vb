@@ -100,8 +100,7 @@ Public Class SalesOrderDataAdapter
         Get
             ' A new empty collection is returned on each call, so mappings added by callers
             ' are not kept.
-            Dim arrTmp As New System.Data.Common.DataTableMappingCollection
-            Return arrTmp
+            Return New System.Data.Common.DataTableMappingCollection
         End Get
     End Property
 
@@ -278,9 +277,7 @@ Public Class SalesOrderDataAdapter
                 ' written so far and is then rethrown.
                 connDefault.BeginTransaction() '* BEGIN ROOT BLOCK
 
-                For Each rowSalesOrder As SalesOrderDataSet.SalesOrderRow In SalesOrderSet.SalesOrder
-                    Me.rowSalesOrder = rowSalesOrder
-
+                For Each rowSalesOrder In SalesOrderSet.SalesOrder
                     ' Unchanged rows are skipped, so they are neither checked nor locked.
                     If Helpers.IsRowChanged(Me.rowSalesOrder) Then
                         ReadRowSalesorder()

@@ -114,8 +114,7 @@ Public Class SalesOrderDetailDataAdapter
     ''' </summary>
     Public ReadOnly Property TableMappings() As ITableMappingCollection Implements IDataAdapter.TableMappings
         Get
-            Dim mapCollection As System.Data.Common.DataTableMappingCollection = New System.Data.Common.DataTableMappingCollection()
-            Return mapCollection
+            Return New System.Data.Common.DataTableMappingCollection()
         End Get
     End Property
 
@@ -480,8 +479,7 @@ Public Class SalesOrderDetailDataAdapter
                 ' All inserts, updates and deletes for the dataset share one transaction. Any
                 ' exception rolls back rows already written and rethrows.
                 connDefault.BeginTransaction()
-                For Each currentRow As SalesOrderDetailDataSet.SalesOrderDetailRow In Me.SalesOrderDetailSet.SalesOrderDetail
-                    rowSalesOrderDetail = currentRow
+                For Each rowSalesOrderDetail In Me.SalesOrderDetailSet.SalesOrderDetail
                     ' Unchanged rows are skipped. Added rows are inserted, Deleted rows (flagged
                     ' by ReadRowSalesorderdetail) are deleted, and the remaining changed rows are
                     ' updated.

@@ -114,7 +114,6 @@ Public Class SalesOrderDetailDataReader : Implements IDisposable
 
   Public Function DeleteBySalesOrderID(ByVal salesOrderID As Long) As Integer
     init_reader() 
-    Dim iRowCount As Integer = 0
     connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
 
@@ -127,9 +126,7 @@ Public Class SalesOrderDetailDataReader : Implements IDisposable
     cmSalesOrderDetailDelete2.SetParameter(0, salesOrderID)
 
     ' Returns zero when the order has no lines.
-    iRowCount = cmSalesOrderDetailDelete2.ExecuteStmt()
-
-    Return iRowCount
+    Return cmSalesOrderDetailDelete2.ExecuteStmt()
   End Function
 
 

@@ -63,8 +63,7 @@ Public Class SalesOrderDetailTransactionDataAdapter
     ''' </summary>
     Public ReadOnly Property TableMappings() As System.Data.ITableMappingCollection Implements System.Data.IDataAdapter.TableMappings
         Get
-            Dim tableMappingCollection As New System.Data.Common.DataTableMappingCollection()
-            Return tableMappingCollection
+            Return New System.Data.Common.DataTableMappingCollection()
         End Get
     End Property
 

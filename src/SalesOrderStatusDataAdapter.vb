@@ -77,8 +77,7 @@ Public Class SalesOrderStatusDataAdapter
     ''' </summary>
     Public ReadOnly Property TableMappings() As ITableMappingCollection Implements System.Data.IDataAdapter.TableMappings
         Get
-            Dim tm As New DataTableMappingCollection
-            Return tm
+            Return New DataTableMappingCollection
         End Get
     End Property
 
@@ -410,12 +409,9 @@ Public Class SalesOrderStatusDataAdapter
         ' set with this in the generic event arguments
         ' for doing that we use the SQL Server IDENTITY function that returns the last key inserted in the table
         AfterConfirmSalesorderstatus()
-        Dim selectCmdStr As String
 
-        selectCmdStr = "INSERT INTO [SalesOrderStatus] " & _
-        "([IsGetDataFromDeviceRequired]) VALUES (@IsGetDataFromDeviceRequired); SELECT SCOPE_IDENTITY()"
-
-        Dim cmInsert As Deklarit.Data.ReadWriteCommand = connDefault.GetCommand(selectCmdStr, False)
+        Dim cmInsert As Deklarit.Data.ReadWriteCommand = connDefault.GetCommand("INSERT INTO [SalesOrderStatus] " & _
+        "([IsGetDataFromDeviceRequired]) VALUES (@IsGetDataFromDeviceRequired); SELECT SCOPE_IDENTITY()", False)
         If cmInsert.IDbCommand.Parameters.Count = 0 Then
             cmInsert.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@IsGetDataFromDeviceRequired", DbType.Boolean))
         End If

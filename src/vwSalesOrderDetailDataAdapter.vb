@@ -132,8 +132,7 @@ Public Class vwSalesOrderDetailDataAdapter
 
     Public ReadOnly Property TableMappings() As ITableMappingCollection Implements System.Data.IDataAdapter.TableMappings
         Get
-            Dim tableMappingCollectionInstance As New System.Data.Common.DataTableMappingCollection()
-            Return tableMappingCollectionInstance
+            Return New System.Data.Common.DataTableMappingCollection()
         End Get
     End Property
 
