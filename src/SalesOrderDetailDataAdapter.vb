@@ -449,13 +449,13 @@ Public Class SalesOrderDetailDataAdapter
 
             Dim providerFactory As System.Data.Common.DbProviderFactory = System.Data.Common.DbProviderFactories.GetFactory("System.Data.SqlClient")
 
-            Dim sqlParameter1 As System.Data.Common.DbParameter
+            Dim parameter As System.Data.Common.DbParameter
 
-            sqlParameter1 = providerFactory.CreateParameter()
-            sqlParameter1.ParameterName = "SalesOrderDetailID"
-            sqlParameter1.DbType = DbType.Int64
+            parameter = providerFactory.CreateParameter()
+            parameter.ParameterName = "SalesOrderDetailID"
+            parameter.DbType = DbType.Int64
 
-            fillDataParameters = New System.Data.Common.DbParameter() {sqlParameter1}
+            fillDataParameters = New System.Data.Common.DbParameter() {parameter}
         End If
 
         Return fillDataParameters

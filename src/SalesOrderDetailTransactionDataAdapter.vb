@@ -189,10 +189,10 @@ Public Class SalesOrderDetailTransactionDataAdapter
     Public Overridable Function GetFillParameters() As System.Data.IDataParameter() Implements System.Data.IDataAdapter.GetFillParameters
         If fillDataParameters Is Nothing Then
             Dim dbFactory As System.Data.Common.DbProviderFactory = System.Data.Common.DbProviderFactories.GetFactory("System.Data.SqlClient")
-            Dim Param1 As System.Data.Common.DbParameter = dbFactory.CreateParameter
-            Param1.ParameterName = "SalesOrderDetailTransactionID"
-            Param1.DbType = DbType.Int64
-            fillDataParameters = New System.Data.Common.DbParameter() {Param1}
+            Dim parameter As System.Data.Common.DbParameter = dbFactory.CreateParameter
+            parameter.ParameterName = "SalesOrderDetailTransactionID"
+            parameter.DbType = DbType.Int64
+            fillDataParameters = New System.Data.Common.DbParameter() {parameter}
         End If
         Return fillDataParameters
     End Function
@@ -548,21 +548,21 @@ Public Class SalesOrderDetailTransactionDataAdapter
 
     ''' <summary>
     ''' The reader is already on its first row when this runs. Each pass adds the filled row, starts
-    ''' a fresh one and advances the reader. It stops when rows run out or cont reaches maxRows.
+    ''' a fresh one and advances the reader. It stops when rows run out or counter reaches maxRows.
     ''' With maxRows -1 the count never matches, so all rows are read.
     ''' </summary>
     Private Sub LoadDataSalesorderdetailtransaction(ByVal maxRows As Integer)
-        Dim cont As Integer = 0
+        Dim counter As Integer = 0
         If RcdFound3 <> 0 Then
             ScanLoadSalesorderdetailtransaction()
-            While (RcdFound3 <> 0 AndAlso cont <> maxRows)
-                cont = (cont + 1)
+            While (RcdFound3 <> 0 AndAlso counter <> maxRows)
+                counter = (counter + 1)
                 LoadRowSalesorderdetailtransaction()
                 CreateNewRowSalesorderdetailtransaction()
                 ScanNextSalesorderdetailtransaction()
             End While
         End If
-        If cont > 0 Then
+        If counter > 0 Then
             RcdFound3 = 1
         End If
         ScanEndSalesorderdetailtransaction()

@@ -237,11 +237,11 @@ Public Class SalesOrderStatusDataAdapter
     ''' </summary>
     Public Overridable Function GetFillParameters() As IDataParameter() Implements System.Data.IDataAdapter.GetFillParameters
         If fillDataParameters Is Nothing Then
-            Dim factory2 As DbProviderFactory = DbProviderFactories.GetFactory("System.Data.SqlClient")
-            Dim param2 As DbParameter = factory2.CreateParameter()
-            param2.ParameterName = "SalesOrderStatusID"
-            param2.DbType = DbType.Int64
-            fillDataParameters = New DbParameter() {param2}
+            Dim factory As DbProviderFactory = DbProviderFactories.GetFactory("System.Data.SqlClient")
+            Dim parameter As DbParameter = factory.CreateParameter()
+            parameter.ParameterName = "SalesOrderStatusID"
+            parameter.DbType = DbType.Int64
+            fillDataParameters = New DbParameter() {parameter}
         End If
         Return fillDataParameters
     End Function
@@ -332,31 +332,31 @@ Public Class SalesOrderStatusDataAdapter
 
 
     Private Sub GetByPrimaryKey()
-        Dim cm2 As Deklarit.Data.ReadWriteCommand
+        Dim cmSelect As Deklarit.Data.ReadWriteCommand
 
-        cm2 = connDefault.GetCommand( _
+        cmSelect = connDefault.GetCommand( _
             "SELECT [SalesOrderStatusID], [IsGetDataFromDeviceRequired] " & _
             "FROM [SalesOrderStatus] WITH (NOLOCK) WHERE [SalesOrderStatusID] = @SalesOrderStatusID ", _
              False)
 
         ' The parameter is added only when the command has none, so a command that already carries
         ' it does not get a duplicate.
-        If cm2.IDbCommand.Parameters.Count = 0 Then
-            cm2.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@SalesOrderStatusID", DbType.Int64))
+        If cmSelect.IDbCommand.Parameters.Count = 0 Then
+            cmSelect.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@SalesOrderStatusID", DbType.Int64))
         End If
-        cm2.SetParameter(0, rowSalesOrderStatus("SalesOrderStatusID"))
-        Dim dr2 As IDataReader = cm2.FetchData()
-        If cm2.HasMoreRows Then
+        cmSelect.SetParameter(0, rowSalesOrderStatus("SalesOrderStatusID"))
+        Dim drSelect As IDataReader = cmSelect.FetchData()
+        If cmSelect.HasMoreRows Then
             RcdFound4 = 1
-            rowSalesOrderStatus("SalesOrderStatusID") = dsDefault.Db.GetInt64(dr2, 0)
-            rowSalesOrderStatus("IsGetDataFromDeviceRequired") = dsDefault.Db.GetBoolean(dr2, 1)
+            rowSalesOrderStatus("SalesOrderStatusID") = dsDefault.Db.GetInt64(drSelect, 0)
+            rowSalesOrderStatus("IsGetDataFromDeviceRequired") = dsDefault.Db.GetBoolean(drSelect, 1)
             sMode4 = Gx_mode
             Gx_mode = StatementType.Select
             Gx_mode = sMode4
         Else
             RcdFound4 = 0
         End If
-        dr2.Close()
+        drSelect.Close()
     End Sub
 
 
@@ -601,13 +601,13 @@ dsDefault.Db.GetBoolean(SalesOrderStatusSelect4, 1)
         ' BeginLoadData suspends constraint checks during the load. EndLoadData checks them again
         ' and can throw a ConstraintException. EnforceConstraints is then restored to its previous
         ' value.
-        Dim e As Boolean = SalesOrderStatusSet.EnforceConstraints
+        Dim enforceConstraints As Boolean = SalesOrderStatusSet.EnforceConstraints
         SalesOrderStatusSet.SalesOrderStatus.BeginLoadData()
         ' do a scan to read ALL the rows of the table
         ScanStartSalesorderstatus(startRow, maxRows)
 
         SalesOrderStatusSet.SalesOrderStatus.EndLoadData()
-        SalesOrderStatusSet.EnforceConstraints = e
+        SalesOrderStatusSet.EnforceConstraints = enforceConstraints
     End Sub
 
     Private Sub LoadDataSalesorderstatus(ByVal maxRows As Integer)
@@ -646,13 +646,13 @@ dsDefault.Db.GetBoolean(SalesOrderStatusSelect4, 1)
 
 
     Private Sub LoadBySalesOrderStatusID(ByVal startRow As Integer, ByVal maxRows As Integer)
-        Dim e As Boolean = SalesOrderStatusSet.EnforceConstraints
+        Dim enforceConstraints As Boolean = SalesOrderStatusSet.EnforceConstraints
         SalesOrderStatusSet.SalesOrderStatus.BeginLoadData()
 
         ScanBySalesOrderStatusID(startRow, maxRows)
 
         SalesOrderStatusSet.SalesOrderStatus.EndLoadData()
-        SalesOrderStatusSet.EnforceConstraints = e
+        SalesOrderStatusSet.EnforceConstraints = enforceConstraints
         If SalesOrderStatusSet.SalesOrderStatus.Count > 0 Then
             rowSalesOrderStatus = SalesOrderStatusSet.SalesOrderStatus(SalesOrderStatusSet.SalesOrderStatus.Count - 1)
         End If

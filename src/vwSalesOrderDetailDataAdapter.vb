@@ -43,7 +43,7 @@ Public Class vwSalesOrderDetailDataAdapter
 	Dim m__ItemQtyIsNull As Boolean
 	Dim m__ItemActualQtyIsNull As Boolean
 	
-	Dim AV8strSale As String
+	Dim m_strSalesOrderNo As String
 	
 	Dim m_SalesOrderNo as String
 	Dim m_ItemNo as String
@@ -155,10 +155,10 @@ Public Class vwSalesOrderDetailDataAdapter
 	Overridable Function GetFillParameters() As IDataParameter() Implements System.Data.IDataAdapter.GetFillParameters
 		if fillDataParameters Is Nothing then
                 Dim dbFactory As System.Data.Common.DbProviderFactory = System.Data.Common.DbProviderFactories.GetFactory("System.Data.SqlClient")
-                Dim param1 As System.Data.Common.DbParameter = dbFactory.CreateParameter()
-                param1.ParameterName = "strSalesOrderNo" 
-                param1.DbType = DbType.AnsiString
-                fillDataParameters = New System.Data.Common.DbParameter() {param1}
+                Dim parameter As System.Data.Common.DbParameter = dbFactory.CreateParameter()
+                parameter.ParameterName = "strSalesOrderNo" 
+                parameter.DbType = DbType.AnsiString
+                fillDataParameters = New System.Data.Common.DbParameter() {parameter}
 		End If
 		Return fillDataParameters
 	End Function
@@ -175,7 +175,7 @@ Public Class vwSalesOrderDetailDataAdapter
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
         vwSalesOrderDetailSet = dataSet
 		SetFillParameters( strSalesOrderNo )
-		AV8strSale= strSalesOrderNo
+		m_strSalesOrderNo= strSalesOrderNo
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
 
@@ -192,7 +192,7 @@ Public Class vwSalesOrderDetailDataAdapter
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
         vwSalesOrderDetailSet = dataSet
         SetFillParameters(strSalesOrderNo)
-        AV8strSale= strSalesOrderNo
+        m_strSalesOrderNo= strSalesOrderNo
 
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
@@ -330,7 +330,7 @@ Public Class vwSalesOrderDetailDataAdapter
 				Else
 					sWhereSep = " AND "
 				End If
-				totalRecCount =	GetInternalRecordCount(AV8strSale)
+				totalRecCount =	GetInternalRecordCount(m_strSalesOrderNo)
 				m_TopRowCount= IIf( totalRecCount >= startRow + maxRows , maxRows, IIf(totalRecCount >= startRow, totalRecCount - startRow, 0 ))
 
 				if m_TopRowCount = 0 Then
@@ -373,7 +373,7 @@ Public Class vwSalesOrderDetailDataAdapter
 			cmSalesOrderDetailSelect2.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strSalesOrderNo", DbType.AnsiString, 50))
 		End If
 		
-		cmSalesOrderDetailSelect2.SetParameter(0, AV8strSale)
+		cmSalesOrderDetailSelect2.SetParameter(0, m_strSalesOrderNo)
 		cmSalesOrderDetailSelect2.ErrorMask = cmSalesOrderDetailSelect2.ErrorMask Or ErrorMask.ReturnsNoRows
         SalesOrderDetailSelect2 = cmSalesOrderDetailSelect2.FetchData()
 
@@ -481,7 +481,7 @@ Public Class vwSalesOrderDetailDataAdapter
 
         ' Begin const Initialize
         
-        AV8strSale = ""
+        m_strSalesOrderNo = ""
 		
         scmdbuf = ""
         m_WhereString = ""
