@@ -866,7 +866,6 @@ Public Class SalesOrderDetailDataAdapter
             rowSalesOrderDetail("ItemTxnID") = dsDefault.Db.GetString(SalesOrderDetailSelect5, 7)
             rowSalesOrderDetail("ItemInvoicedQty") = dsDefault.Db.GetString(SalesOrderDetailSelect5, 8)
             rowSalesOrderDetail("SalesOrderID") = dsDefault.Db.GetInt64(SalesOrderDetailSelect5, 9)
-            rowSalesOrderDetail("SalesOrderNo") = dsDefault.Db.GetString(SalesOrderDetailSelect5, 5)
         End If
     End Sub
 

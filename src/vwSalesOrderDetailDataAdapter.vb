@@ -213,7 +213,7 @@ Public Class vwSalesOrderDetailDataAdapter
             reccount = GetInternalRecordCount(strSalesOrderNo)
 
 		Finally
-			CleanUp()
+			Cleanup()
 		End Try
         Return reccount
 	End Function
@@ -385,7 +385,6 @@ Public Class vwSalesOrderDetailDataAdapter
 			m_ItemDescription = dsDefault.Db.GetString(SalesOrderDetailSelect2, 4, m__ItemDescriptionIsNull)
 			m_ItemQty = dsDefault.Db.GetString(SalesOrderDetailSelect2, 5, m__ItemQtyIsNull)
 			m_ItemActualQty = dsDefault.Db.GetString(SalesOrderDetailSelect2, 6, m__ItemActualQtyIsNull)
-			m_SalesOrderNo = dsDefault.Db.GetString(SalesOrderDetailSelect2, 2, m__SalesOrderNoIsNull)
 			rowSalesOrderDetail = vwSalesOrderDetailSet.SalesOrderDetail.NewSalesOrderDetailRow()
 			rowSalesOrderDetail("SalesOrderDetailID") = Iif ( m__SalesOrderDetailIDIsNull, Convert.DBNull, m_SalesOrderDetailID )
 			rowSalesOrderDetail("SalesOrderID") = Iif ( m__SalesOrderIDIsNull, Convert.DBNull, m_SalesOrderID )
