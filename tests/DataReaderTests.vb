@@ -1,5 +1,5 @@
 ''' <summary>
-''' J11: streaming rows with the five data readers.
+''' Streaming rows with the five data readers.
 ''' </summary>
 Public Class DataReaderTests
     Implements IClassFixture(Of TestDatabase)

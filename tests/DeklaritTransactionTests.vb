@@ -1,5 +1,5 @@
 ''' <summary>
-''' J12: one transaction across several saves.
+''' One transaction across several saves.
 ''' </summary>
 Public Class DeklaritTransactionTests
     Implements IClassFixture(Of TestDatabase)

@@ -1,5 +1,5 @@
 ''' <summary>
-''' J6 and J7: loading and saving order lines.
+''' Loading and saving order lines.
 ''' </summary>
 Public Class SalesOrderDetailTests
     Implements IClassFixture(Of TestDatabase)

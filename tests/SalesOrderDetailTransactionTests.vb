@@ -1,5 +1,5 @@
 ''' <summary>
-''' J8 and J9: loading and saving picking transactions.
+''' Loading and saving picking transactions.
 ''' </summary>
 Public Class SalesOrderDetailTransactionTests
     Implements IClassFixture(Of TestDatabase)

@@ -2,7 +2,7 @@ Imports Microsoft.Data.Sqlite
 Imports Microsoft.Practices.EnterpriseLibrary.Common.Configuration
 
 ''' <summary>
-''' J1, J2, J3, J13 and J14: the factory, loading and saving sales order statuses, their DataSet's
+''' The factory, loading and saving sales order statuses, their DataSet's
 ''' serialization, and the tables FillSchema describes.
 ''' </summary>
 Public Class SalesOrderStatusTests

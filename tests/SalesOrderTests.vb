@@ -1,5 +1,5 @@
 ''' <summary>
-''' J4 and J5: loading and saving sales orders.
+''' Loading and saving sales orders.
 ''' </summary>
 Public Class SalesOrderTests
     Implements IClassFixture(Of TestDatabase)

@@ -1,5 +1,5 @@
 ''' <summary>
-''' J10: listing an order's lines by order number.
+''' Listing an order's lines by order number.
 ''' </summary>
 Public Class vwSalesOrderDetailTests
     Implements IClassFixture(Of TestDatabase)
